@@ -8,7 +8,10 @@ mkdir -p .run src/App_Data
 [ -f .run/fastcgi.pid ] && kill "$(cat .run/fastcgi.pid)" 2>/dev/null || true
 [ -f .run/nginx.pid ] && nginx -p "$PWD/" -c deploy/nginx.conf -e .run/nginx.error.log -s stop 2>/dev/null || true
 rm -f .run/*.pid
-[ "$1" = stop ] && exit 0
+if [ "$1" = stop ]; then
+    [ -f .run/postgres ] && pg_ctlcluster $(cat .run/postgres) main stop && rm .run/postgres
+    exit 0
+fi
 
 missing=""
 for pkg in mono-runtime mono-fastcgi-server4 libmono-system-web-extensions4.0-cil nginx-light postgresql; do
@@ -26,7 +29,7 @@ dotnet build stubs/Login.vbproj -nologo -v:q
 
 pgversion=$(ls /usr/lib/postgresql | sort -n | tail -1)
 pg_lsclusters -h | grep -q "^$pgversion main" || pg_createcluster "$pgversion" main
-pg_ctlcluster "$pgversion" main start 2>/dev/null || true
+pg_ctlcluster "$pgversion" main start 2>/dev/null && echo "$pgversion" >.run/postgres || true
 asadmin() { runuser -u postgres -- psql -qtAc "$1"; }
 [ "$(asadmin "SELECT 1 FROM pg_roles WHERE rolname = 'emr'")" = 1 ] || asadmin "CREATE ROLE emr LOGIN PASSWORD 'emr'"
 [ "$(asadmin "SELECT 1 FROM pg_database WHERE datname = 'emr'")" = 1 ] || asadmin "CREATE DATABASE emr OWNER emr"

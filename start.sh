@@ -33,7 +33,7 @@ pg_ctlcluster "$pgversion" main start 2>/dev/null && echo "$pgversion" >.run/pos
 asadmin() { runuser -u postgres -- psql -qtAc "$1"; }
 [ "$(asadmin "SELECT 1 FROM pg_roles WHERE rolname = 'emr'")" = 1 ] || asadmin "CREATE ROLE emr LOGIN PASSWORD 'emr'"
 [ "$(asadmin "SELECT 1 FROM pg_database WHERE datname = 'emr'")" = 1 ] || asadmin "CREATE DATABASE emr OWNER emr"
-export PGPASSWORD=emr
+export PGPASSWORD=emr PGOPTIONS="-c client_min_messages=warning"
 psql -h localhost -U emr -d emr -q -v ON_ERROR_STOP=1 -f db/schema.sql -f db/sample.sql
 
 setsid nohup fastcgi-mono-server4 /applications=/:"$PWD/src/" /socket=tcp:127.0.0.1:9000 >.run/fastcgi.log 2>&1 &

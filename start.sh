@@ -14,7 +14,7 @@ if [ "$1" = stop ]; then
 fi
 
 missing=""
-for pkg in mono-runtime mono-fastcgi-server4 libmono-system-web-extensions4.0-cil nginx-light postgresql; do
+for pkg in mono-runtime mono-fastcgi-server4 libmono-system-web-extensions4.0-cil nginx postgresql; do
     dpkg -s $pkg >/dev/null 2>&1 || missing="$missing $pkg"
 done
 if [ -n "$missing" ]; then

@@ -200,6 +200,9 @@ Public Class EMR_PastPersonalHistory
             SavePersonalHistory = True
         Catch ex As Exception
             SavePersonalHistory = False
+            RunScript("ShowError('Error','Personal history could not be saved');")
+            Dim [myClass] As New GenFunction
+            [myClass].AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod.Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         Finally
             RunScript("$('#btSave').removeAttr('disabled');")
         End Try
@@ -208,6 +211,13 @@ Public Class EMR_PastPersonalHistory
     Protected Sub btSave_Click(sender As Object, e As EventArgs) Handles btSave.Click
         Dim sPatientId As String
         sPatientId = Request("PT_NO").Trim()
+        Dim clsgen As New GenFunction
+        clsgen.CheckSession()
+        Dim opBll As New OpConsultBLL
+        If Not opBll.IsEditable(Request("VisitNo"), sPatientId, Request("DoCode")) Then
+            RunScript("ShowError('Warning','This visit can no longer be edited');")
+            Exit Sub
+        End If
         SavePersonalHistory(sPatientId)
     End Sub
     Private Sub DisableControls()

@@ -47,6 +47,11 @@ Public Class PageTests
         browser.Open(ptNo, visitNo, doCode)
         Assert.Equal(HttpStatusCode.OK, browser.Response.StatusCode)
         Assert.Contains("id=""btSave""", browser.Html)
+
+        Dim expired As New Site With {.Html = browser.Html, .Url = browser.Url}
+        expired.Save("txthEducation=BA")
+        Assert.StartsWith("/Login.aspx?ReturnUrl=", expired.Response.Headers.Location.OriginalString)
+        Assert.Equal(0L, CLng(Site.Sql("SELECT count(*) FROM personalhistory WHERE pt_no = @p0", ptNo)))
     End Sub
 
     <Fact>
@@ -106,7 +111,13 @@ Public Class PageTests
         Dim browser As Site = New Site().SignIn("U1")
 
         Assert.Contains(ReadOnlyScript, browser.Open(ptNo, NewVisit(ptNo, doCode, 3, True), doCode).Html)
-        Assert.DoesNotContain(ReadOnlyScript, browser.Open(ptNo, NewVisit(ptNo, doCode, 0, False), doCode).Html)
+        Dim visitNo As String = NewVisit(ptNo, doCode, 0, False)
+        Assert.DoesNotContain(ReadOnlyScript, browser.Open(ptNo, visitNo, doCode).Html)
+
+        Site.Sql("UPDATE consultations SET closed = true WHERE visitno = @p0", visitNo)
+        browser.Save("txthEducation=BA")
+        Assert.Contains("ShowError('Warning','This visit can no longer be edited');", browser.Html)
+        Assert.Equal(0L, CLng(Site.Sql("SELECT count(*) FROM personalhistory WHERE pt_no = @p0", ptNo)))
     End Sub
 
     <Fact>
@@ -137,6 +148,10 @@ Public Class PageTests
         Site.Sql("INSERT INTO occupations VALUES (@p0, 'Weaver')", ptNo & "W")
         Dim visitNo As String = NewVisit(ptNo, doCode, 0, False)
         Dim page As Site = New Site().SignIn("U1").Open(ptNo, visitNo, doCode)
+
+        page.Save("txthEducation=BA", "txtNoPregnacy=three")
+        Assert.Contains("ShowError('Error','Personal history could not be saved');$('#btSave').removeAttr('disabled');", page.Html)
+        Assert.Equal(0L, CLng(Site.Sql("SELECT count(*) FROM personalhistory WHERE pt_no = @p0", ptNo)))
 
         page.Save("txtOccupation=Weaver", $"hidOccupationCode={ptNo}W", "txthEducation=BA", "txtSons=1", "txtNoDaughters=2",
                   "txtNoPregnacy=3", "dpMStatus=W", "rdbPhysical=3", "txtNotesOnPersonal=Vegetarian.")

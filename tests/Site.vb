@@ -10,7 +10,7 @@ Public Class Site
     Private ReadOnly client As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = New CookieContainer()})
     Public Response As HttpResponseMessage
     Public Html As String
-    Private url As String
+    Public Url As String
 
     Public Shared Function NewId(prefix As String) As String
         Return prefix & Guid.NewGuid().ToString("N").Substring(0, 10)

@@ -29,13 +29,13 @@ Public Class EMR_PastPersonalHistory
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Dim BPPTB As New PatientBLL
+        Dim patientBll As New PatientBLL
         Dim objBLL As New PatientHistoryBLL
 
         Dim rsno As DataTable
         Dim lCount As Integer = 0
         Dim sLoadType As String = ""
-        Dim objSettingsDto As New DoctorSettingsDto
+        Dim objSettingsDto As DoctorSettingsDto
         Dim setBll As New SettingsBLL
         Dim drPrevious As DataRow
 
@@ -52,7 +52,7 @@ Public Class EMR_PastPersonalHistory
             strVisitnum = Request("VisitNo")
             strDoctorCode = Request("DoCode")
 
-            rsno = BPPTB.GetPatientById(strptno.Trim, "", "", "", "")
+            rsno = patientBll.GetPatientById(strptno.Trim, "", "", "", "")
 
             txtOccupation.Value = rsno.Rows(0).Item("OCCUPATION") + ""
             hidOccupationCode.Value = rsno.Rows(0).Item("OccupationCode") + ""
@@ -101,7 +101,7 @@ Public Class EMR_PastPersonalHistory
     End Sub
     Private Function LoadPersonalHistory(sPatientId As String) As Boolean
         Dim objBLL As New PatientHistoryBLL
-        Dim dt As New DataTable
+        Dim dt As DataTable
 
         dt = objBLL.LoadPersonalHistory(sPatientId)
         If dt.Rows.Count >= 1 Then
@@ -144,7 +144,7 @@ Public Class EMR_PastPersonalHistory
         Try
             dto.HighestEducation = txthEducation.Value
             If dpMStatus.SelectedIndex <> 0 Then
-                dto.MaritalStatusCode = CType(dpMStatus.SelectedItem.Value, String)
+                dto.MaritalStatusCode = dpMStatus.SelectedItem.Value
             End If
 
             dto.NotesOnPersonalHistory = txtNotesOnPersonal.Value
@@ -201,8 +201,8 @@ Public Class EMR_PastPersonalHistory
         Catch ex As Exception
             SavePersonalHistory = False
             RunScript("ShowError('Error','Personal history could not be saved');")
-            Dim [myClass] As New GenFunction
-            [myClass].AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod.Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            Dim clsgen As New GenFunction
+            clsgen.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod.Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         Finally
             RunScript("$('#btSave').removeAttr('disabled');")
         End Try
@@ -227,14 +227,14 @@ Public Class EMR_PastPersonalHistory
                 RunScript("$(document).ready(function() {    $('input, select,  textarea').attr('disabled','disabled'); });")
             End If
         Catch ex As Exception
-            Dim [myClass] As New GenFunction
-            [myClass].AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod.Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            Dim clsgen As New GenFunction
+            clsgen.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod.Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub
 
 
     Private Sub RunScript(ByVal Script As String)
-        ScriptManager.RegisterClientScriptBlock(Me, Me.GetType, DateTime.Now.ToString("yyyyMMddHHmmss") & CType(Rnd(1500), String), Script, True)
+        ScriptManager.RegisterClientScriptBlock(Me, Me.GetType, DateTime.Now.ToString("yyyyMMddHHmmss") & Rnd(1500), Script, True)
     End Sub
 
 End Class

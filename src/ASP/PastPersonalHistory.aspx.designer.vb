@@ -186,11 +186,9 @@ Namespace ASP
             Dim ctrl As HtmlTableCell = New HtmlTableCell("td")
             ctrl.NoWrap = True
             CType(ctrl, IAttributeAccessor).SetAttribute("class", "TableData FS11")
-            Dim pregnancyText As HtmlInputText
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            <span class=""TableData FS11 NoPad"">" & vbCrLf & "                                "))
-            pregnancyText = __BuildControltxtNoPregnacy()
-            parser.AddParsedSubObject(pregnancyText)
+            parser.AddParsedSubObject(__BuildControltxtNoPregnacy())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            </span>" & vbCrLf & "                        "))
             Return ctrl
         End Function
@@ -508,66 +506,39 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Sub __BuildControl__control3(ByVal __ctrl As Control)
-            Dim changedHidden As HtmlInputHidden
-            Dim physicalList, psychologyList, sexList As RadioButtonList
-            Dim notesArea, pastHistoryArea As HtmlTextArea
-            Dim saveButton As Button
-            Dim modeHidden As HtmlInputHidden
-            Dim occupationText As HtmlInputText
-            Dim occupationCodeHidden As HtmlInputHidden
-            Dim maritalStatusList As DropDownList
-            Dim maritalCodeHidden As HtmlInputHidden
-            Dim sonsText, daughtersText, educationText As HtmlInputText
-            Dim obstetricRow As HtmlTableRow
             Dim parser As IParserAccessor = __ctrl
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 634, True))
-            changedHidden = __BuildControlhdnChanged()
-            parser.AddParsedSubObject(changedHidden)
+            parser.AddParsedSubObject(__BuildControlhdnChanged())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(634, 979, True))
-            occupationText = __BuildControltxtOccupation()
-            parser.AddParsedSubObject(occupationText)
+            parser.AddParsedSubObject(__BuildControltxtOccupation())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                "))
-            occupationCodeHidden = __BuildControlhidOccupationCode()
-            parser.AddParsedSubObject(occupationCodeHidden)
+            parser.AddParsedSubObject(__BuildControlhidOccupationCode())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1613, 734, True))
-            maritalStatusList = __BuildControldpMStatus()
-            parser.AddParsedSubObject(maritalStatusList)
+            parser.AddParsedSubObject(__BuildControldpMStatus())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            " & vbCrLf & "                            "))
-            maritalCodeHidden = __BuildControlhidMaritalCode()
-            parser.AddParsedSubObject(maritalCodeHidden)
+            parser.AddParsedSubObject(__BuildControlhidMaritalCode())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2347, 758, True))
-            sonsText = __BuildControltxtSons()
-            parser.AddParsedSubObject(sonsText)
+            parser.AddParsedSubObject(__BuildControltxtSons())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3105, 753, True))
-            daughtersText = __BuildControltxtNoDaughters()
-            parser.AddParsedSubObject(daughtersText)
+            parser.AddParsedSubObject(__BuildControltxtNoDaughters())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3858, 783, True))
-            educationText = __BuildControltxthEducation()
-            parser.AddParsedSubObject(educationText)
+            parser.AddParsedSubObject(__BuildControltxthEducation())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4641, 507, True))
-            obstetricRow = __BuildControltrObstetric()
-            parser.AddParsedSubObject(obstetricRow)
+            parser.AddParsedSubObject(__BuildControltrObstetric())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                    <tr class=""MedTR"">" & vbCrLf & "                        <td class=""style1"" nowrap="""">" & vbCrLf & "                            Physical Strength" & vbCrLf & "                        </td>" & vbCrLf & "                        <td nowrap="""" >" & vbCrLf & "                            "))
-            physicalList = __BuildControlrdbPhysical()
-            parser.AddParsedSubObject(physicalList)
+            parser.AddParsedSubObject(__BuildControlrdbPhysical())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5148, 727, True))
-            psychologyList = __BuildControlrdbPsycology()
-            parser.AddParsedSubObject(psychologyList)
+            parser.AddParsedSubObject(__BuildControlrdbPsycology())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5875, 720, True))
-            sexList = __BuildControlrdbSex()
-            parser.AddParsedSubObject(sexList)
+            parser.AddParsedSubObject(__BuildControlrdbSex())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6595, 1146, True))
-            notesArea = __BuildControltxtNotesOnPersonal()
-            parser.AddParsedSubObject(notesArea)
+            parser.AddParsedSubObject(__BuildControltxtNotesOnPersonal())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7741, 828, True))
-            pastHistoryArea = __BuildControltxtPastHistory()
-            parser.AddParsedSubObject(pastHistoryArea)
+            parser.AddParsedSubObject(__BuildControltxtPastHistory())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8569, 861, True))
-            saveButton = __BuildControlbtSave()
-            parser.AddParsedSubObject(saveButton)
+            parser.AddParsedSubObject(__BuildControlbtSave())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "        "))
-            modeHidden = __BuildControlhidMode()
-            parser.AddParsedSubObject(modeHidden)
+            parser.AddParsedSubObject(__BuildControlhidMode())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    </div>" & vbCrLf & "                        "))
         End Sub
 
@@ -585,19 +556,13 @@ Namespace ASP
             Dim ctrl As HtmlForm = New HtmlForm()
             form1 = ctrl
             ctrl.ID = "form1"
-            Dim scriptManager As ScriptManager
-            Dim loadMessage As UpdateProgress
-            Dim updatePanel As UpdatePanel
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "        "))
-            scriptManager = __BuildControlScriptManager1()
-            parser.AddParsedSubObject(scriptManager)
+            parser.AddParsedSubObject(__BuildControlScriptManager1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "        "))
-            loadMessage = __BuildControldivLoadMessage()
-            parser.AddParsedSubObject(loadMessage)
+            parser.AddParsedSubObject(__BuildControldivLoadMessage())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "        "))
-            updatePanel = __BuildControlUpdatePanel1()
-            parser.AddParsedSubObject(updatePanel)
+            parser.AddParsedSubObject(__BuildControlUpdatePanel1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
             Return ctrl
         End Function

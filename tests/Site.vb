@@ -32,8 +32,8 @@ Public Class Site
     End Function
 
     Public Function Open(ptNo As String, visitNo As String, doCode As String) As Site
-        url = $"{BaseUrl}/EMR/PastPersonalHistory.aspx?pt_no={ptNo}&VisitNo={visitNo}&DoCode={doCode}&Popup=N"
-        Return Send(HttpMethod.Get, url, Nothing)
+        Url = $"{BaseUrl}/EMR/PastPersonalHistory.aspx?pt_no={ptNo}&VisitNo={visitNo}&DoCode={doCode}&Popup=N"
+        Return Send(HttpMethod.Get, Url, Nothing)
     End Function
 
     ''' <summary>Save &amp; Continue as the browser posts it: the form's hidden fields, with the fields given.</summary>
@@ -46,7 +46,7 @@ Public Class Site
             form(field.Split("="c)(0)) = field.Substring(field.IndexOf("="c) + 1)
         Next
         form("__EVENTTARGET") = "btSave"
-        Return Send(HttpMethod.Post, url, form)
+        Return Send(HttpMethod.Post, Url, form)
     End Function
 
     Public Function Send(method As HttpMethod, address As String, form As Dictionary(Of String, String)) As Site
